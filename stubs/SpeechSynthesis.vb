@@ -1,0 +1,20 @@
+' Stand-in for the UWP host's speech synthesis, which does not run here: espeak-ng speaks instead.
+Namespace Windows.Media.SpeechSynthesis
+    Public Class SpeechSynthesizer
+        ''' <summary>The text spoken by espeak-ng's Japanese voice, as WAV.</summary>
+        Public Function SynthesizeTextToStreamAsync(text As String) As Task(Of SpeechSynthesisStream)
+            Dim stream As New SpeechSynthesisStream()
+            Using espeak = Process.Start(New ProcessStartInfo("espeak-ng", {"-v", "ja", "--stdout", text}) With {.RedirectStandardOutput = True})
+                espeak.StandardOutput.BaseStream.CopyTo(stream)
+                espeak.WaitForExit()
+            End Using
+            stream.Position = 0
+            Return Task.FromResult(stream)
+        End Function
+    End Class
+
+    Public Class SpeechSynthesisStream
+        Inherits IO.MemoryStream
+        Public ReadOnly Property ContentType As String = "audio/wav"
+    End Class
+End Namespace
