@@ -9,7 +9,7 @@ Public Class MainPageTests
     Private Shared ReadOnly 熟語 As XElement() = XElement.Load(Path.Combine(AppContext.BaseDirectory, "yonmojijyukugo.xml")).Elements().ToArray()
     Private Shared ReadOnly 起動画面 As Integer = 5 + 熟語.Length
 
-    ''' <summary>App.Main を入力行で動かし、起動後の画面の行を返す</summary>
+    ''' <summary>App.Main を入力行で動かし、画面の行を返す</summary>
     Private Shared Function Run(ParamArray input As String()) As String()
         Dim screen As New StringWriter()
         Console.SetIn(New StringReader(String.Join(vbLf, input)))
