@@ -149,8 +149,9 @@ Public NotInheritable Class MainPage
     Private Async Function taltetixVoice() As Task
         myMedia = MediaElement1
         Dim stream As Windows.Media.SpeechSynthesis.SpeechSynthesisStream
-        Dim media As Windows.Media.SpeechSynthesis.SpeechSynthesizer = New Windows.Media.SpeechSynthesis.SpeechSynthesizer()
-        stream = Await media.SynthesizeTextToStreamAsync(Me.readingText)
+        Using media As Windows.Media.SpeechSynthesis.SpeechSynthesizer = New Windows.Media.SpeechSynthesis.SpeechSynthesizer()
+            stream = Await media.SynthesizeTextToStreamAsync(Me.readingText)
+        End Using
         ' SetSource replaces any stream still playing, so a new selection cuts off the previous
         ' reading.
         myMedia.SetSource(stream, stream.ContentType)
