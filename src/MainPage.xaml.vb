@@ -31,7 +31,7 @@ Public NotInheritable Class MainPage
 
         '検索リスト選択項目の設定
         Dim myContentsList As New List(Of YonmojiContent)
-        For Each x In xmldoc.Descendants("熟語").Select(Function(r) r)
+        For Each x In xmldoc.Descendants("熟語")
             TotalCount += 1
             myContentsList.Add(New YonmojiContent With {.四文字熟語 = x.Element("四文字熟語").Value, .読み = x.Element("読み").Value, .意味 = x.Element("意味").Value})
         Next
@@ -93,7 +93,7 @@ Public NotInheritable Class MainPage
             Await msgdlg.ShowAsync()
             yomiWatermarkTextBox.Focus(FocusState.Pointer)
         Else
-            Dim jyukugoList = xmldoc.Descendants("熟語").Select(Function(c) c)
+            Dim jyukugoList = xmldoc.Descendants("熟語")
             For Each x In jyukugoList
                 ' Only an exact match on the full reading counts; a prefix finds nothing.
                 If x.Element("読み").Value.Equals(yomiWatermarkTextBox.Text) Then
