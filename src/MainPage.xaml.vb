@@ -149,8 +149,8 @@ Public NotInheritable Class MainPage
     Private Async Function taltetixVoice() As Task
         myMedia = MediaElement1
         Dim stream As Windows.Media.SpeechSynthesis.SpeechSynthesisStream
-        Using media As Windows.Media.SpeechSynthesis.SpeechSynthesizer = New Windows.Media.SpeechSynthesis.SpeechSynthesizer()
-            stream = Await media.SynthesizeTextToStreamAsync(Me.readingText)
+        Using synthesizer As Windows.Media.SpeechSynthesis.SpeechSynthesizer = New Windows.Media.SpeechSynthesis.SpeechSynthesizer()
+            stream = Await synthesizer.SynthesizeTextToStreamAsync(Me.readingText)
         End Using
         ' SetSource replaces any stream still playing, so a new selection cuts off the previous
         ' reading.
